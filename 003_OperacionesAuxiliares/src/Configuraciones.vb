@@ -1,0 +1,69 @@
+Public Class Configuraciones
+    ''' <summary>
+    ''' Loads the provider first, then locks every field. Only btnmodificar stays enabled, so it is
+    ''' the one way to unlock them.
+    ''' </summary>
+    Private Sub Configuraciones_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        confiiniciales()
+        deshabilitar()
+    End Sub
+
+    Private Sub cmbApife_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbApife.SelectedIndexChanged
+        Dim desval As String = ""
+        Dim codval As Integer = 0
+        Dim provedoor As New Proveedores
+
+        desval = cmbApife.Text.Trim
+        ' Text matching none of the three providers leaves Tag at 0.
+        If desval = provedoor.Ingenia.desproveedor Then
+            codval = provedoor.Ingenia.codproveedor
+        ElseIf desval = provedoor.GarlaRel.desproveedor Then
+            codval = provedoor.GarlaRel.codproveedor
+        ElseIf desval = provedoor.Kiga.desproveedor Then
+            codval = provedoor.Kiga.codproveedor
+        End If
+
+        cmbApife.Text = desval
+        cmbApife.Tag = codval
+
+    End Sub
+
+    Public Sub confiiniciales()
+        Dim codval As Integer = Principal.codproveedorxml
+        Dim provedoor As New Proveedores
+        Dim desval As String = ""
+
+        ' A stored code matching no provider leaves the text empty but keeps that code in Tag.
+        If codval = provedoor.Ingenia.codproveedor Then
+            desval = provedoor.Ingenia.desproveedor
+        ElseIf codval = provedoor.GarlaRel.codproveedor Then
+            desval = provedoor.GarlaRel.desproveedor
+        ElseIf codval = provedoor.Kiga.codproveedor Then
+            desval = provedoor.Kiga.desproveedor
+        End If
+
+        cmbApife.Text = desval
+        ' Tag is set after Text because setting Text can select an item and run
+        ' cmbApife_SelectedIndexChanged, which writes its own Tag.
+        cmbApife.Tag = codval
+    End Sub
+
+    Public Sub habilitar()
+        txtempresa.Enabled = True
+        txturlapi.Enabled = True
+        cmbApife.Enabled = True
+        cmbversion.Enabled = True
+        btnguardar.Enabled = True
+    End Sub
+    Public Sub deshabilitar()
+        txtempresa.Enabled = False
+        txturlapi.Enabled = False
+        cmbApife.Enabled = False
+        cmbversion.Enabled = False
+        btnguardar.Enabled = False
+    End Sub
+
+    Private Sub btnmodificar_Click(sender As Object, e As EventArgs) Handles btnmodificar.Click
+        habilitar()
+    End Sub
+End Class
