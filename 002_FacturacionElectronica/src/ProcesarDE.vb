@@ -53,7 +53,14 @@ Public Class ProcesarDE
             Else
                 If EnviarCorreoHabilitado Then
                     Try
-
+                        Dim correo As String = objFuncion.Descripcion_Tabla("EMAIL", "CLIENTES", "CODCLIENTE", objFuncion.Descripcion_Tabla("CODCLIENTE", datosTabla.nombreTabla, "CDC", item.cdc, EmpCodigo), EmpCodigo)
+                        Dim adjuntos As New List(Of String)
+                        If comproba = 1 Then
+                            adjuntos.Add(Path.Combine(Path.GetTempPath, "KUDE_" & item.cdc & ".pdf"))
+                            File.WriteAllBytes(adjuntos(0), Convert.FromBase64String(objFuncion.Descripcion_Tabla("KUDE", datosTabla.nombreTabla, "CDC", item.cdc, EmpCodigo)))
+                        End If
+                        objFuncion.SendMail(New List(Of String) From {correo}, "Comprobante Electronico " & item.cdc, adjuntos, EmpCodigo,
+                                            Net.Mail.AlternateView.CreateAlternateViewFromString("Comprobante electronico aprobado, CDC " & item.cdc & mensaje, Nothing, "text/html"))
                     Catch ex As Exception
                         MsgBox("Ha ocurrido un error al enviar el correo." & vbNewLine & "Detalles:" & vbNewLine & ex.Message, MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Facturación Electronica")
                     End Try
@@ -92,7 +99,7 @@ Public Class ProcesarDE
             Dim base64Data = New Funcion.Funcion().Descripcion_Tabla("KUDE", datosTabla.nombreTabla, datosTabla.campoCodigo, codigo, 1)
             Dim binaryData() As Byte = Convert.FromBase64String(base64Data)
             ' Time parts are not zero-padded, so 9:05:07 becomes "957".
-            Dim dirArchivo As String = direccion & " \Temp_" & Now.ToShortDateString.Replace("/", "") & "_" & Now.Hour & Now.Minute & Now.Second & ".pdf"
+            Dim dirArchivo As String = direccion & "\Temp_" & Now.ToShortDateString.Replace("/", "") & "_" & Now.Hour & Now.Minute & Now.Second & ".pdf"
             ' Write the decoded data to a file
             File.WriteAllBytes(dirArchivo, Convert.FromBase64String(base64Data))
             printPDF(dirArchivo, Impresora)
@@ -116,6 +123,7 @@ Public Class ProcesarDE
                     Catch ex As Exception
 
                     End Try
+                    objFuncion.guardarDatosFacElectronica(Codigo, rsFE.cdc, rsFE.operationId, rsFE.deGenerado, estadoSet, rsFE.estado, Nothing, datosTabla)
 
                 ElseIf response.StatusCode.GetHashCode = 400 Then
                     ' A 400 body that does not match BadRequest400 throws, and the outer Catch
@@ -152,6 +160,12 @@ Public Class ProcesarDE
                         For Each item As DocmentoElectronicoAsincronoResponse.Errore In rsFE.errores
                             MsgBox("Documento Electronico incorrecto " & vbNewLine & "Sucursal = " & item.nroEstablecimiento & vbNewLine & "Pto. Expedicion = " & item.puntodeExpedicion & vbNewLine & "Numero = " & item.nroDocumento & vbNewLine & "Serie = " & item.numeroSerie & vbNewLine & "No se pudo enviar debido al siguiente error:" & vbNewLine & item.descripcion, MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Facturacion Electronica")
                         Next
+                    End If
+                    If Not rsFE.resultados Is Nothing Then
+                        For Each item As DocmentoElectronicoAsincronoResponse.Resultado In rsFE.resultados
+                            objFuncion.guardarDatosDocumentoElectronicoAsincrono(item.nroEstablecimiento, item.puntodeExpedicion, item.nroDocumento, codComprobante, item.cdc, item.operationId, item.deGenerado, rsFE.numeroLote, datosTabla, Nothing)
+                        Next
+                        AguardarRespuestaLote(rsFE, datosTabla, codComprobante, dtComprobantes)
                     End If
 
                 ElseIf response.StatusCode.GetHashCode = 400 Then

@@ -15,11 +15,11 @@ Public Class Configuraciones
 
         desval = cmbApife.Text.Trim
         ' Text matching none of the three providers leaves Tag at 0.
-        If desval = provedoor.Ingenia.desproveedor Then
+        If UCase(desval) = UCase(provedoor.Ingenia.desproveedor) Then
             codval = provedoor.Ingenia.codproveedor
-        ElseIf desval = provedoor.GarlaRel.desproveedor Then
+        ElseIf UCase(desval) = UCase(provedoor.GarlaRel.desproveedor) Then
             codval = provedoor.GarlaRel.codproveedor
-        ElseIf desval = provedoor.Kiga.desproveedor Then
+        ElseIf UCase(desval) = UCase(provedoor.Kiga.desproveedor) Then
             codval = provedoor.Kiga.codproveedor
         End If
 
@@ -65,5 +65,24 @@ Public Class Configuraciones
 
     Private Sub btnmodificar_Click(sender As Object, e As EventArgs) Handles btnmodificar.Click
         habilitar()
+    End Sub
+
+    ''' <summary>
+    ''' Guarda el proveedor y la version elegidos en configuracionversion.xml y vuelve a bloquear los campos.
+    ''' </summary>
+    Private Sub btnguardar_Click(sender As Object, e As EventArgs) Handles btnguardar.Click
+        Dim versiones As New Versiones
+        Dim codversion As Integer = 0
+        If UCase(cmbversion.Text.Trim) = UCase(versiones.ConEsquemaDe.desversion) Then
+            codversion = versiones.ConEsquemaDe.codversion
+        ElseIf UCase(cmbversion.Text.Trim) = UCase(versiones.SinEsquemaDe.desversion) Then
+            codversion = versiones.SinEsquemaDe.codversion
+        End If
+
+        Dim configuracion As New ConfiguracionVersionXml
+        configuracion.EscribirConfiguracion(cmbApife.Tag, codversion)
+        Principal.codproveedorxml = cmbApife.Tag
+        Principal.codversionxml = codversion
+        deshabilitar()
     End Sub
 End Class

@@ -30,10 +30,10 @@ Public Class ConsultaCDC
         If keyAscii = 42 Then
             Buscar_Tabla("TIPOCOMPROBANTE", "DESCOMPROBANTE", "CODCOMPROBANTE", "NUMTIPOCOMPRO", "Tipo Comprobante", "", "", "", "", "", "", "", "", "", "", "", "")
             ' The fields stay unchanged when the search returns key "0".
-            If Campo_clave_tablas <> "0" Then
-                MetroTextBox2.Tag = Campo_clave_tablas
-                MetroTextBox2.Text = Campo_numero_tablas
-                MetroLabel3.Text = Campo_descripcion_tablas
+            If CodigoBus <> "0" Then
+                MetroTextBox2.Tag = CodigoBus
+                MetroTextBox2.Text = NumCodigoBus
+                MetroLabel3.Text = DescripcionBus
 
             End If
         Else

@@ -1,4 +1,4 @@
-Public Class NominacionDE
+Partial Public Class Nominacion
 End Class
 
 Public Class parametros

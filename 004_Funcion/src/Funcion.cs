@@ -157,6 +157,7 @@ namespace Funcion
                     //comparo ambos DV
                     if (Operators.CompareString(dv, dvVerif, false) != 0) {
                         Interaction.MsgBox("El digito verificador del cliente es incorrecto, Verifique", MsgBoxStyle.Information, null);
+                        return Conversions.ToString(false);
                     }
                 }
             }

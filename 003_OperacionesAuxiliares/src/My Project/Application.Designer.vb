@@ -1,0 +1,19 @@
+Namespace My
+    ''' <summary>
+    ''' Arranque del programa: la ventana principal es formFacturacionElectronica.
+    ''' </summary>
+    Partial Friend Class MyApplication
+        <Global.System.Diagnostics.DebuggerStepThroughAttribute()>
+        Public Sub New()
+            MyBase.New(Global.Microsoft.VisualBasic.ApplicationServices.AuthenticationMode.Windows)
+            Me.IsSingleInstance = False
+            Me.EnableVisualStyles = True
+            Me.ShutDownStyle = Global.Microsoft.VisualBasic.ApplicationServices.ShutdownMode.AfterMainFormCloses
+        End Sub
+
+        <Global.System.Diagnostics.DebuggerStepThroughAttribute()>
+        Protected Overrides Sub OnCreateMainForm()
+            Me.MainForm = Global.Operaciones_Auxiliares.formFacturacionElectronica
+        End Sub
+    End Class
+End Namespace
