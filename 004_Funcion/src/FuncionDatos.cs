@@ -16,7 +16,7 @@ namespace Funcion
 
         /// <summary>
         /// Text of campo (a column or an expression) in the row of tabla whose campoClave equals
-        /// valor; "0" when there is no such row.
+        /// valor; "0" when there is no such row or the value is NULL.
         /// </summary>
         public string Descripcion_Tabla(string campo, string tabla, string campoClave, object valor, long empresa)
         {
@@ -27,7 +27,7 @@ namespace Funcion
                 var comando = new SqlCommand("SELECT " + campo + " FROM " + tabla + " WHERE " + campoClave + " = @valor", cnn2);
                 comando.Parameters.AddWithValue("@valor", valor ?? DBNull.Value);
                 object dato = comando.ExecuteScalar();
-                return dato == null ? "0" : Conversions.ToString(dato is DBNull ? "" : dato);
+                return dato == null || dato is DBNull ? "0" : Conversions.ToString(dato);
             }
             finally
             {
