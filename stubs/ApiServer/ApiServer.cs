@@ -1,4 +1,4 @@
-// Stand-in for the e-invoicing provider's REST API (SIFEN, Paraguay), for tests only: an HTTP server on
+// Stand-in for the e-invoicing provider's REST API (SIFEN, Paraguay), for tests and runs: an HTTP server on
 // 127.0.0.1 that checks posted documents and batches, issues CDCs, answers batch queries and receiver
 // nominations, computing every reply from what it was sent. Usage: ApiServer PORT
 // Control: POST /stub/set-offline (body true|false), GET /stub/set-offline, GET /stub/ultima-nominacion.
