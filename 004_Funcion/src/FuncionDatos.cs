@@ -7,9 +7,9 @@ namespace Funcion
     public partial class Funcion
     {
         private SqlConnection cnn;
-        // Shared by every instance: it is set by the methods that open their own connection and
-        // read by those that expect it to be set already.
-        private static BD.ABD ser;
+        // Shared by every instance: it holds a connection maker from the start, and the methods
+        // that open their own connection give it a new one.
+        private static BD.ABD ser = new BD.ABD();
         private string sql;
         private SqlCommand cmd;
         private SqlDataAdapter da;
