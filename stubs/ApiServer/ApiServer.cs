@@ -1,7 +1,7 @@
 // Stand-in for the e-invoicing provider's REST API (SIFEN, Paraguay), for tests and runs: an HTTP server on
 // 127.0.0.1 that checks posted documents and batches, issues CDCs, answers batch queries and receiver
 // nominations, computing every reply from what it was sent. Usage: ApiServer PORT
-// Control: POST /stub/set-offline (body true|false), GET /stub/set-offline, GET /stub/ultima-nominacion.
+// Control: POST /stub/set-offline (body true|false), GET /stub/ultima-nominacion.
 using System.Net;
 using System.Security;
 using System.Text;
@@ -30,15 +30,12 @@ void Handle()
     var path = rq.Url!.AbsolutePath.TrimEnd('/').ToLowerInvariant();
     var text = new StreamReader(rq.InputStream, Encoding.UTF8).ReadToEnd();
     bool get = rq.HttpMethod == "GET";
-    if (path == "/stub/set-offline")
+    if (path == "/stub/set-offline" && !get)
     {
-        if (!get)
-        {
-            var v = text.Trim().Trim('"').ToLowerInvariant();
-            if (v is not ("true" or "false" or "1" or "0")) { Send(400, Err("400", "cuerpo esperado: true o false")); return; }
-            offline = v is "true" or "1";
-            if (!offline) foreach (var l in lotes.Values.Where(l => l.Sent == null).Distinct().ToList()) Enviar(l);
-        }
+        var v = text.Trim().Trim('"').ToLowerInvariant();
+        if (v is not ("true" or "false")) { Send(400, Err("400", "cuerpo esperado: true o false")); return; }
+        offline = v == "true";
+        if (!offline) foreach (var l in lotes.Values.Where(l => l.Sent == null).Distinct().ToList()) Enviar(l);
         Send(200, JsonValue.Create(offline)); return;
     }
     if (path == "/stub/ultima-nominacion")

@@ -13,7 +13,6 @@ namespace PdfiumViewer
 
     public interface IPdfDocument : IDisposable
     {
-        PrintDocument CreatePrintDocument();
         PrintDocument CreatePrintDocument(PdfPrintMode printMode);
     }
 

@@ -1,5 +1,5 @@
 // Stand-in mail server for the project's tests and runs: a small SMTP server on
-// 127.0.0.1 with STARTTLS and AUTH LOGIN/PLAIN (any user/password accepted).
+// 127.0.0.1 with STARTTLS and AUTH LOGIN (any user/password accepted).
 // Each message received is written, as sent in DATA, to OUTDIR as one .eml file.
 // Usage: SmtpServer PORT OUTDIR CERT.pfx   (see cert.sh; pfx has an empty password)
 using System.Net;
@@ -45,7 +45,7 @@ async Task Serve(Stream s)
         switch (p[0].ToUpperInvariant())
         {
             case "EHLO":
-                await w.WriteAsync("250-localhost\r\n" + (tls ? "" : "250-STARTTLS\r\n") + "250-AUTH LOGIN PLAIN\r\n250 8BITMIME\r\n");
+                await w.WriteAsync("250-localhost\r\n" + (tls ? "" : "250-STARTTLS\r\n") + "250 AUTH LOGIN\r\n");
                 break;
             case "STARTTLS":
                 await w.WriteLineAsync("220 ready");
@@ -60,9 +60,8 @@ async Task Serve(Stream s)
                 w = new StreamWriter(s, Encoding.Latin1) { NewLine = "\r\n", AutoFlush = true };
                 break;
             case "AUTH":
-                var login = p[1].ToUpperInvariant() == "LOGIN";
-                if (p.Length < 3) { await w.WriteLineAsync(login ? "334 VXNlcm5hbWU6" : "334 "); await r.ReadLineAsync(); }
-                if (login) { await w.WriteLineAsync("334 UGFzc3dvcmQ6"); await r.ReadLineAsync(); }
+                if (p.Length < 3) { await w.WriteLineAsync("334 VXNlcm5hbWU6"); await r.ReadLineAsync(); }
+                await w.WriteLineAsync("334 UGFzc3dvcmQ6"); await r.ReadLineAsync();
                 await w.WriteLineAsync("235 ok");
                 break;
             case "DATA":

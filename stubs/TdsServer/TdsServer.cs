@@ -142,90 +142,46 @@ static class TdsServer
         o.WriteByte(tok); W16(o, status); W16(o, cmd); o.Write(BitConverter.GetBytes(count));
     }
 
-    // RPC request: only sp_executesql (ProcID 10 or by name): @stmt, @params, then the values.
+    // RPC request: only sp_executesql (ProcID 10): @stmt, @params, then the values.
     static void Rpc(MemoryStream o, byte[] m)
     {
         int p = I32(m, 0);
-        int nl = U16(m, p); p += 2;
-        string proc = "";
-        if (nl == 0xFFFF) { proc = U16(m, p) == 10 ? "sp_executesql" : "#" + U16(m, p); p += 2; }
-        else { proc = U.GetString(m, p, nl * 2); p += nl * 2; }
-        p += 2;
+        bool executesql = U16(m, p) == 0xFFFF && U16(m, p + 2) == 10;
+        p += 6;
         var ps = new List<(string, object)>();
         try
         {
-            while (p < m.Length && m[p] != 0xFF && m[p] != 0x80)
+            while (executesql && p < m.Length && m[p] != 0xFF && m[p] != 0x80)
             {
                 int n = m[p++];
                 string name = U.GetString(m, p, n * 2); p += n * 2 + 1;
                 ps.Add((name, Value(m, ref p)));
             }
-            if (!proc.EndsWith("sp_executesql", StringComparison.OrdinalIgnoreCase) || ps.Count == 0 || ps[0].Item2 is not string)
-                throw new NotSupportedException("TdsServer: only sp_executesql is supported, not " + proc);
+            if (!executesql || ps.Count == 0 || ps[0].Item2 is not string)
+                throw new NotSupportedException("TdsServer: only sp_executesql is supported");
         }
         catch (Exception e) { Error(o, e.Message, 0xFE); return; }
         Exec(o, (string)ps[0].Item2, ps.Skip(2).ToList(), true);
     }
 
-    // Reads one TYPE_INFO and value of an RPC parameter; returns a value SQLite can bind.
+    // Reads one TYPE_INFO and value of an RPC parameter: INTN or NVARCHAR (the long form as PLP).
     static object Value(byte[] m, ref int p)
     {
-        int t = m[p++], n;
-        switch (t)
+        int t = m[p++];
+        if (t == 0x26)
         {
-            case 0x30: case 0x32: n = 1; break;              // INT1, BIT
-            case 0x34: n = 2; break;                          // INT2
-            case 0x38: case 0x3B: case 0x7A: case 0x3A: n = 4; break; // INT4, FLT4, MONEY4, DATETIM4
-            case 0x7F: case 0x3E: case 0x3C: case 0x3D: n = 8; break; // INT8, FLT8, MONEY, DATETIME
-            case 0x26: case 0x68: case 0x6D: case 0x6E: case 0x6F: case 0x24: // INTN, BITN, FLTN, MONEYN, DATETIMN, GUID
-                p++; n = m[p++]; break;
-            case 0x6A: case 0x6C:                             // DECIMALN, NUMERICN
-                {
-                    p += 2; int scale = m[p++]; n = m[p++];
-                    if (n == 0) return null;
-                    var mag = new byte[17]; Array.Copy(m, p + 1, mag, 0, n - 1);
-                    var v = (double)new System.Numerics.BigInteger(mag) / Math.Pow(10, scale);
-                    v = m[p] == 1 ? v : -v; p += n;
-                    return v;
-                }
-            case 0xE7: case 0xEF: case 0xA7: case 0xAF: case 0xA5: case 0xAD: // N/VAR/CHAR, VAR/BINARY
-                {
-                    int max = U16(m, p); p += 2;
-                    if (t != 0xA5 && t != 0xAD) p += 5;
-                    byte[] b;
-                    if (max == 0xFFFF) b = Plp(m, ref p);
-                    else { int len = U16(m, p); p += 2; b = len == 0xFFFF ? null : m[p..(p + len)]; if (b != null) p += len; }
-                    return Bytes(t, b);
-                }
-            case 0x63: case 0x23: case 0x22:                  // NTEXT, TEXT, IMAGE
-                {
-                    p += t == 0x22 ? 4 : 9;
-                    int len = I32(m, p); p += 4;
-                    if (len == -1) return null;
-                    p += len;
-                    return Bytes(t, m[(p - len)..p]);
-                }
-            default: throw new NotSupportedException("TdsServer: unsupported parameter type 0x" + t.ToString("X2"));
+            p++; int n = m[p++];
+            if (n == 0) return null;
+            var s = m.AsSpan(p, n); p += n;
+            return n == 1 ? s[0] : n == 2 ? BitConverter.ToInt16(s) : n == 4 ? BitConverter.ToInt32(s) : BitConverter.ToInt64(s);
         }
-        if (n == 0) return null;
-        var s = m.AsSpan(p, n); p += n;
-        switch (t)
-        {
-            case 0x32: case 0x68: return s[0] != 0 ? 1L : 0L;
-            case 0x24: return new Guid(s).ToString();
-            case 0x3B: case 0x3E: case 0x6D: return n == 4 ? BitConverter.ToSingle(s) : BitConverter.ToDouble(s);
-            case 0x7A: case 0x3C: case 0x6E:
-                return n == 4 ? BitConverter.ToInt32(s) / 10000.0 : (((long)BitConverter.ToInt32(s) << 32) | BitConverter.ToUInt32(s[4..])) / 10000.0;
-            case 0x3A: case 0x3D: case 0x6F:
-                var d = n == 4 ? new DateTime(1900, 1, 1).AddDays(BitConverter.ToUInt16(s)).AddMinutes(BitConverter.ToUInt16(s[2..]))
-                               : new DateTime(1900, 1, 1).AddDays(BitConverter.ToInt32(s)).AddMilliseconds(Math.Round(BitConverter.ToUInt32(s[4..]) * 10 / 3.0));
-                return d.ToString("yyyy-MM-dd HH:mm:ss.fff");
-            default: return n == 1 ? s[0] : n == 2 ? BitConverter.ToInt16(s) : n == 4 ? BitConverter.ToInt32(s) : BitConverter.ToInt64(s);
-        }
+        if (t != 0xE7) throw new NotSupportedException("TdsServer: unsupported parameter type 0x" + t.ToString("X2"));
+        int max = U16(m, p); p += 7;
+        byte[] b;
+        if (max == 0xFFFF) b = Plp(m, ref p);
+        else { int len = U16(m, p); p += 2; b = len == 0xFFFF ? null : m[p..(p + len)]; if (b != null) p += len; }
+        return b == null ? null : U.GetString(b);
     }
-
-    static object Bytes(int t, byte[] b) =>
-        b == null ? null : t is 0xE7 or 0xEF or 0x63 ? U.GetString(b) : t is 0xA7 or 0xAF or 0x23 ? Encoding.Latin1.GetString(b) : b;
 
     static byte[] Plp(byte[] m, ref int p)
     {
@@ -283,21 +239,19 @@ static class TdsServer
     }
 
     // Column types come from the values: integers -> int (bigint if any value needs it),
-    // reals -> float, anything else -> nvarchar(4000), or nvarchar(max) when a value is longer.
+    // anything else -> nvarchar(4000), or nvarchar(max) when a value is longer.
     static void Result(MemoryStream o, SqliteDataReader r, List<object[]> rows)
     {
         int nc = r.FieldCount;
-        var kind = new int[nc]; // 0 null only, 1 int, 2 bigint, 3 float, 4 nvarchar, 5 nvarchar(max)
+        var kind = new int[nc]; // 0 null only, 1 int, 2 bigint, 4 nvarchar, 5 nvarchar(max)
         foreach (var row in rows)
             for (int i = 0; i < nc; i++)
             {
                 var v = row[i];
-                if (v is byte[] b) v = row[i] = Convert.ToBase64String(b);
                 int k = v switch
                 {
                     DBNull => 0,
                     long l => l is >= int.MinValue and <= int.MaxValue ? 1 : 2,
-                    double => 3,
                     string s => s.Length > 4000 ? 5 : 4,
                     _ => 4
                 };
@@ -312,7 +266,6 @@ static class TdsServer
             {
                 case 1: o.WriteByte(0x26); o.WriteByte(4); break;
                 case 2: o.WriteByte(0x26); o.WriteByte(8); break;
-                case 3: o.WriteByte(0x6D); o.WriteByte(8); break;
                 default: o.WriteByte(0xE7); W16(o, kind[i] == 5 ? 0xFFFF : 8000); o.Write(collation); break;
             }
             var name = r.GetName(i);
@@ -329,7 +282,6 @@ static class TdsServer
                 {
                     case 1: o.WriteByte((byte)(nul ? 0 : 4)); if (!nul) o.Write(BitConverter.GetBytes((int)(long)v)); break;
                     case 2: o.WriteByte((byte)(nul ? 0 : 8)); if (!nul) o.Write(BitConverter.GetBytes((long)v)); break;
-                    case 3: o.WriteByte((byte)(nul ? 0 : 8)); if (!nul) o.Write(BitConverter.GetBytes(Convert.ToDouble(v))); break;
                     default:
                         var b = nul ? null : U.GetBytes(Convert.ToString(v, System.Globalization.CultureInfo.InvariantCulture));
                         if (kind[i] == 4) { W16(o, nul ? 0xFFFF : b.Length); if (!nul) o.Write(b); }
