@@ -84,17 +84,20 @@ Public Class ProcesarDE
         Dim printMode As PdfiumViewer.PdfPrintMode = PdfiumViewer.PdfPrintMode.CutMargin
         Dim doc As PdfiumViewer.IPdfDocument = PdfiumViewer.PdfDocument.Load(dir)
         Dim printDoc As Printing.PrintDocument = doc.CreatePrintDocument(printMode)
-        printDoc.PrinterSettings.PrinterName = impresora
-        printDoc.Print()
-        printDoc.Dispose()
-        doc.Dispose()
-        ' The file is deleted once the print job has been submitted. dir must therefore be a
-        ' temporary copy and not a file to keep.
-        IO.File.Delete(dir) 'eliminar el archivo cuando ya se imprimió
+        Try
+            printDoc.PrinterSettings.PrinterName = impresora
+            printDoc.Print()
+        Finally
+            printDoc.Dispose()
+            doc.Dispose()
+            ' The file is deleted once the print job has been submitted or has failed. dir must
+            ' therefore be a temporary copy and not a file to keep.
+            IO.File.Delete(dir) 'eliminar el archivo cuando ya se imprimió
+        End Try
     End Sub
     Public Shared Sub imprimirKude(codigo As Long, direccion As String, Impresora As String, datosTabla As DatosTabla)
-        ' Any failure, such as no stored KUDE, bad base64 or a printer error, ends the method
-        ' silently and nothing is printed.
+        ' Any failure, such as no stored KUDE, bad base64 or a printer error, is shown to the user
+        ' and nothing is printed.
         Try
             Dim base64Data = New Funcion.Funcion().Descripcion_Tabla("KUDE", datosTabla.nombreTabla, datosTabla.campoCodigo, codigo, 1)
             Dim binaryData() As Byte = Convert.FromBase64String(base64Data)
@@ -104,7 +107,7 @@ Public Class ProcesarDE
             File.WriteAllBytes(dirArchivo, Convert.FromBase64String(base64Data))
             printPDF(dirArchivo, Impresora)
         Catch ex As Exception
-
+            MsgBox("Atencion(imprimirKude):" & vbNewLine & ex.Message, MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Facturacion Electronica")
         End Try
     End Sub
     Async Function ProcesarSincrono(JsonRequest As String, urlMetodo As String, headers As List(Of Ws.Header), datosTabla As Funcion.DatosTabla, Codigo As Long) As Task(Of Boolean)
@@ -124,6 +127,7 @@ Public Class ProcesarDE
 
                     End Try
                     objFuncion.guardarDatosFacElectronica(Codigo, rsFE.cdc, rsFE.operationId, rsFE.deGenerado, estadoSet, rsFE.estado, Nothing, datosTabla)
+                    Return True
 
                 ElseIf response.StatusCode.GetHashCode = 400 Then
                     ' A 400 body that does not match BadRequest400 throws, and the outer Catch
@@ -137,8 +141,9 @@ Public Class ProcesarDE
         Catch e As Exception
             MsgBox("Atencion(ProcesarSincrono3):" & vbNewLine & e.Message, MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Facturacion Electronica")
         End Try
-        ' Always returns True, whether the document was accepted, rejected or failed.
-        Return True
+        ' True only when the provider's reply was received and stored; a 400, any other failure or
+        ' no reply gives False.
+        Return False
     End Function
     Async Function ProcesarAsincrono(JsonRequest As String, urlMetodo As String, headers As List(Of Ws.Header), datosTabla As Funcion.DatosTabla, dtComprobantes As DataTable, codComprobante As Integer, Optional enviarCorreo As Boolean = False, Optional codproveedor As Integer = 0) As Task(Of Integer)
         Dim rsFE As EsquemasFacturacionElectronica.DocmentoElectronicoAsincronoResponse.OK201
@@ -149,7 +154,7 @@ Public Class ProcesarDE
             ' arrive.
             Me.EnviarCorreoHabilitado = enviarCorreo
 
-            Dim response As RestSharp.RestResponse = Await WebService._post(urlMetodo, JsonRequest, Nothing, codproveedor)
+            Dim response As RestSharp.RestResponse = Await WebService._post(urlMetodo, JsonRequest, headers?.ToArray, codproveedor)
             ' The raw body and status are exposed to the caller whatever the outcome.
             RespuestaApiNominacion = response.Content
             codigoApiNominacion = response.StatusCode

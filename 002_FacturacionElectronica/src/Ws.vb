@@ -130,7 +130,8 @@ Public Class Ws
     End Function
     ''' <summary>
     ''' The PDF is loaded outside the Try, so a missing or unreadable file throws to the caller. The
-    ''' file is deleted only if printing finishes without an exception.
+    ''' file is deleted only if printing finishes without an exception; after a failure both documents
+    ''' are still disposed.
     ''' </summary>
     Public Shared Sub ImprimirPDF(ByVal fileName As String, ByVal impresora As String)
         Dim doc As PdfDocument = PdfDocument.Load(fileName)
@@ -142,6 +143,8 @@ Public Class Ws
             doc.Dispose()
             File.Delete(fileName)
         Catch ex As Exception
+            printDoc.Dispose()
+            doc.Dispose()
             MsgBox(ex.Message)
         End Try
 

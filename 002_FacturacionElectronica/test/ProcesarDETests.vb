@@ -27,7 +27,7 @@ Public Class ProcesarDETests
     Public Sub SincronoRechazadoMuestraElMensajeYNoGuarda()
         NuevaVenta(102)
         Using dialogos As New Dialogos
-            Call New ProcesarDE(1).ProcesarSincrono(Documento(102, total:=0), Sincrono, New List(Of Ws.Header), Ventas, 102).Wait()
+            Assert.False(New ProcesarDE(1).ProcesarSincrono(Documento(102, total:=0), Sincrono, New List(Of Ws.Header), Ventas, 102).Result)
             Assert.StartsWith("Atencion(ProcesarSincrono):" & vbCrLf, Assert.Single(dialogos.Textos))
             Assert.Contains("total", dialogos.Textos(0))
         End Using
@@ -46,6 +46,25 @@ Public Class ProcesarDETests
         Assert.NotEqual("", Venta(201, "NUMEROLOTE"))
         Assert.Equal("Aprobado", Venta(201, "ESTADOSET"))
         Assert.IsType(Of DBNull)(Venta(202, "CDC"))
+    End Sub
+
+    <Fact>
+    Public Sub LoteEnviaLosEncabezadosDelLlamador()
+        Configurar(url:="http://127.0.0.1:18081")
+        Dim oyente As New Net.HttpListener
+        oyente.Prefixes.Add("http://127.0.0.1:18081/")
+        oyente.Start()
+        oyente.GetContextAsync().ContinueWith(Sub(t)
+                                                  Dim cuerpo = Text.Encoding.UTF8.GetBytes("{""message"":""" & t.Result.Request.Headers("Authorization") & """}")
+                                                  t.Result.Response.StatusCode = 400
+                                                  t.Result.Response.OutputStream.Write(cuerpo, 0, cuerpo.Length)
+                                                  t.Result.Response.Close()
+                                              End Sub)
+        Using dialogos As New Dialogos
+            Call New ProcesarDE(1).ProcesarAsincrono(Lote(Documento(221)), Asincrono, New List(Of Ws.Header) From {New Ws.Header("Authorization", "Bearer clave")}, Ventas, Comprobantes(221), 1).Wait()
+            Assert.Equal({"Atención API:" & vbCrLf & "Bearer clave"}, dialogos.Textos)
+        End Using
+        oyente.Stop()
     End Sub
 
     <Fact>
@@ -133,7 +152,9 @@ Public Class ProcesarDETests
         Dim direccion = Directory.CreateDirectory(Path.Combine(Path.GetTempPath, "kude" & Guid.NewGuid.ToString("N"))).FullName
         File.Delete("/tmp/fe/kude.prn")
         NuevaVenta(501)
-        ProcesarDE.imprimirKude(501, direccion, "KUDE", Ventas)
+        Using dialogos As New Dialogos
+            ProcesarDE.imprimirKude(501, direccion, "KUDE", Ventas)
+        End Using
         Threading.Thread.Sleep(1500)
         Assert.False(File.Exists("/tmp/fe/kude.prn"))
         NuevaVenta(502, kude:=Kude())

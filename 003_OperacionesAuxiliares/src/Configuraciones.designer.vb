@@ -37,7 +37,7 @@ Partial Class Configuraciones
         '
         'txturlapi
         '
-        Me.txturlapi.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.txturlapi.CharacterCasing = System.Windows.Forms.CharacterCasing.Normal
         Me.txturlapi.CustomButton.Image = Nothing
         Me.txturlapi.CustomButton.Location = New System.Drawing.Point(635, 1)
         Me.txturlapi.CustomButton.Name = ""

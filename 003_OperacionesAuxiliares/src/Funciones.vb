@@ -82,6 +82,7 @@ Module Principal
     Public Sub CargarConfiguraciones()
         Try
             Try
+                dr = New SqlClient.SqlCommand("SELECT * FROM CONFIGURACION", New BD.ABD().Abrir()).ExecuteReader(CommandBehavior.CloseConnection)
                 ' Every row overwrites the same fields, so the last row wins. With no rows, the
                 ' previous values stay.
                 While dr.Read
@@ -106,10 +107,11 @@ Module Principal
                     FORMATOCUENTA = dr("FORMATOCUENTA")
                 End While
             Catch ex As Exception
+                MsgBox("Atencion(CargarConfiguraciones):" & vbNewLine & ex.Message, MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Facturacion Electronica")
             Finally
-                ' If dr is Nothing or already closed, the error raised here is absorbed by the
-                ' outer Try. Any failure leaves the fields that were not yet read at their
-                ' previous values.
+                ' If the query failed, dr is Nothing and the error raised here is absorbed by the
+                ' outer Try, after the user has been told. Any failure leaves the fields that were
+                ' not yet read at their previous values.
                 dr.Close()
             End Try
         Catch ex As Exception

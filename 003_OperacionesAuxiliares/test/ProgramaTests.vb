@@ -45,8 +45,11 @@ Public Class ProgramaTests
 
     <Fact>
     Public Sub AsignarEventosDaFuentesYColoresPorTipoDeControl()
-        Principal.TAMANO1 = "8" : Principal.TAMANO2 = "9" : Principal.TAMANO3 = "10" : Principal.TAMANO4 = "11" : Principal.TAMANO5 = "12"
-        Principal.CONCOLOR1 = "255" : Principal.CONCOLOR2 = "65280" : Principal.CONCOLOR3 = "16711680" : Principal.CONCOLOR4 = "8421504"
+        Ejecutar("DELETE FROM CONFIGURACION")
+        Ejecutar("INSERT INTO CONFIGURACION (COLOR1, COLOR2, COLOR3, COLOR4, COLOR5, COLOR6, COLOR7, COLOR8, COLOR9, COLOR10, TAMANO1, TAMANO2, TAMANO3, TAMANO4, TAMANO5, TAMANO6, FORMATOCUENTA) " &
+                 "VALUES (255, 65280, 16711680, 8421504, 0, 0, 0, 0, 0, 0, '8', '9', '10', '11', '12', '13', '9.9.99')")
+        Principal.CargarConfiguraciones()
+        Assert.Equal("9.9.99", Principal.FORMATOCUENTA)
         Dim texto As New TextBox, etiqueta As New Label, marca As New CheckBox, boton As New Button, grilla As New DataGrid, otro As New MetroFramework.Controls.MetroLabel
         Using fm As New Form
             fm.Controls.AddRange({texto, etiqueta, marca, boton, grilla, otro})
@@ -57,6 +60,11 @@ Public Class ProgramaTests
                          {texto.ForeColor, etiqueta.ForeColor, marca.ForeColor, boton.ForeColor})
             Assert.Equal(9.25F, grilla.HeaderFont.Size)
             Assert.Same(fuenteOtro, otro.Font)
+        End Using
+        Ejecutar("UPDATE CONFIGURACION SET FORMATOCUENTA = NULL")
+        Using dialogos As New Dialogos
+            Principal.CargarConfiguraciones()
+            Assert.StartsWith("Atencion(CargarConfiguraciones):", Assert.Single(dialogos.Textos))
         End Using
     End Sub
 
@@ -69,6 +77,8 @@ Public Class ProgramaTests
             Assert.Equal("INGENIA", fm.cmbApife.Text)
             Assert.False(fm.cmbApife.Enabled)
             fm.btnmodificar.PerformClick()
+            fm.txturlapi.SelectAll() : fm.txturlapi.Paste("http://127.0.0.1:18080/api/v1?emisor=matriz")
+            Assert.Equal("http://127.0.0.1:18080/api/v1?emisor=matriz", fm.txturlapi.Text)
             fm.cmbApife.SelectedItem = "GARLAREL"
             fm.cmbversion.SelectedItem = "SIN ESQUEMAS DE"
             fm.btnguardar.PerformClick()

@@ -168,10 +168,9 @@ namespace Funcion
             }
             var digitos = datoRuc.Trim().Length;
 
-            // InStr searches for the trimmed RUC inside the one-character string "-", so this is
-            // nonzero only when the trimmed input is exactly "-", which the hyphen check above
-            // already lets through.
-            if ((Strings.InStr("-", datoRuc.Trim(), Microsoft.VisualBasic.CompareMethod.Binary)) != 0)
+            // A last hyphen at the end of the trimmed RUC (or a RUC that is only "-") means no check
+            // digit follows it.
+            if ((Strings.InStrRev(datoRuc.Trim(), "-", -1, Microsoft.VisualBasic.CompareMethod.Binary)) == digitos)
             {
                 Interaction.MsgBox("El cliente no posee digito verificador.", MsgBoxStyle.Information, null);
                 return Conversions.ToString(false);
@@ -186,20 +185,26 @@ namespace Funcion
         {
             DataTable dt = new DataTable();
             cnn = new SqlConnection();
-            // The connection comes from the shared ser object, which must already be set, and it
-            // is left open.
+            // The connection comes from the shared ser object and is closed once the value is read.
             cnn = ser.Abrir();
             sql = "";
             sql = "SELECT CASE WHEN JURIDICA IS NULL THEN 0 WHEN CODTIPOOPERACIONDE IS NULL THEN 0 WHEN CODCIUDADDE IS NULL THEN 0 ELSE 1 END FROM CLIENTES WHERE CODCLIENTE = @codcliente";
             cmd = new SqlCommand(sql, cnn);
             cmd.Parameters.AddWithValue("@codcliente", (object)codcliente ?? DBNull.Value);
-            short cantidad_dr = Conversions.ToShort(cmd.ExecuteScalar());
-            return cantidad_dr;
+            try
+            {
+                short cantidad_dr = Conversions.ToShort(cmd.ExecuteScalar());
+                return cantidad_dr;
+            }
+            finally
+            {
+                ser.Cerrar(ref cnn);
+            }
         }
 
         /// <summary>
         /// Runs the given SQL text as is on a newly opened connection and returns the first column
-        /// of the first row. The connection is not closed.
+        /// of the first row. The connection is closed afterwards.
         /// </summary>
         public object executeScalar(string _sql)
         {
@@ -208,7 +213,14 @@ namespace Funcion
             cnn = ser.Abrir();
             sql = _sql;
             cmd = new SqlCommand(sql, cnn);
-            return cmd.ExecuteScalar();
+            try
+            {
+                return cmd.ExecuteScalar();
+            }
+            finally
+            {
+                ser.Cerrar(ref cnn);
+            }
         }
 
         /// <summary>
@@ -265,6 +277,10 @@ namespace Funcion
                 return dt;
             }
 
+            finally
+            {
+                ser.Cerrar(ref cnn);
+            }
 
             return dt;
         }
@@ -448,13 +464,20 @@ namespace Funcion
             correo.AlternateViews.Add(alternateView);
             correo.IsBodyHtml = true;
             correo.Priority = MailPriority.Normal;
-            // The message and the view are disposed only after a successful send. If Send throws,
-            // they stay undisposed.
-            smtp.Send(mensaje);
-            mensaje.Dispose();
+            // The message (with its attachments and views) and the client are disposed whether or
+            // not Send throws.
+            try
+            {
+                smtp.Send(mensaje);
+            }
+            finally
+            {
+                mensaje.Dispose();
+                smtp.Dispose();
+            }
             // The caller's alternateView is disposed here and must not be reused.
             alternateView.Dispose();
-            return false;
+            return true;
         }
 
         /// <summary>

@@ -75,6 +75,13 @@ namespace Funcion.Tests
             Assert.Equal(2, Convert.ToInt32(fn.executeScalar("SELECT COUNT(*) FROM CLIENTES WHERE CODCLIENTE >= 900")));
             DataRow correo = fn.ObtenerConfigMail(1).Rows[0];
             Assert.Equal(new object[] { "2525", "localhost", "u", "p" }, correo.ItemArray);
+            // Each read gives its connection back, so more reads than the pool holds still get one.
+            foreach (Funcion[] f in Enumerable.Range(0, 101).Select(i => new[] { new Funcion(), new Funcion(), new Funcion() }).ToList())
+            {
+                f[0].ClienteValido("900");
+                f[1].executeScalar("SELECT 1");
+                f[2].ConfigDE(ref empresa);
+            }
         }
 
         [Fact]

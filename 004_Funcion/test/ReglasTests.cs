@@ -43,6 +43,7 @@ namespace Funcion.Tests
         [InlineData("80012345-3", "False", "El digito verificador del cliente es incorrecto, Verifique")]
         [InlineData("800123457", "False", "El formato del ruc del cliente es incorrecto. Verifique")]
         [InlineData("-", "False", "El cliente no posee digito verificador.")]
+        [InlineData("80012345-", "False", "El cliente no posee digito verificador.")]
         public void FormatoCorrectoAplicaLasReglasDelRuc(string ruc, string esperado, string mensaje)
         {
             using (var dialogos = new Dialogos())
