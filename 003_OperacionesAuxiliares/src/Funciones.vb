@@ -109,9 +109,9 @@ Module Principal
             Catch ex As Exception
                 MsgBox("Atencion(CargarConfiguraciones):" & vbNewLine & ex.Message, MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Facturacion Electronica")
             Finally
-                ' If the query failed, dr is Nothing and the error raised here is absorbed by the
-                ' outer Try, after the user has been told. Any failure leaves the fields that were
-                ' not yet read at their previous values.
+                ' If the query failed, dr is Nothing (or the earlier, closed reader) and any error
+                ' raised here is absorbed by the outer Try, after the user has been told. Any failure
+                ' leaves the fields that were not yet read at their previous values.
                 dr.Close()
             End Try
         Catch ex As Exception
