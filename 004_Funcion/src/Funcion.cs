@@ -144,18 +144,18 @@ namespace Funcion
             string ruc;
             string dvVerif; string dv;
             //Separo el ruc del dv
-            if (checked(datoRuc.LastIndexOf("-") + 1) > 0)
+            if (datoRuc.LastIndexOf("-") + 1 > 0)
             {
                 ruc = datoRuc.Substring(0, datoRuc.LastIndexOf("-"));
                 //VAlido si el ruc tiene guion e indica digito verificador
-                if (checked(datoRuc.LastIndexOf("-") + 1) < Strings.Len(datoRuc.Trim()))
+                if (datoRuc.LastIndexOf("-") + 1 < Strings.Len(datoRuc.Trim()))
                 {
                     //digito verificador a comparar
-                    dvVerif = datoRuc.Substring(checked(datoRuc.LastIndexOf("-") + 1), 1);
+                    dvVerif = datoRuc.Substring(datoRuc.LastIndexOf("-") + 1, 1);
                     //digito verificador que se genera
                     dv = getDV(ruc);
                     //comparo ambos DV
-                    if (Operators.CompareString(dv, dvVerif, false) != 0) {
+                    if (dv != dvVerif) {
                         Interaction.MsgBox("El digito verificador del cliente es incorrecto, Verifique", MsgBoxStyle.Information, null);
                         return Conversions.ToString(false);
                     }
@@ -170,7 +170,7 @@ namespace Funcion
 
             // A last hyphen at the end of the trimmed RUC (or a RUC that is only "-") means no check
             // digit follows it.
-            if ((Strings.InStrRev(datoRuc.Trim(), "-", -1, Microsoft.VisualBasic.CompareMethod.Binary)) == digitos)
+            if (Strings.InStrRev(datoRuc.Trim(), "-") == digitos)
             {
                 Interaction.MsgBox("El cliente no posee digito verificador.", MsgBoxStyle.Information, null);
                 return Conversions.ToString(false);
@@ -183,18 +183,14 @@ namespace Funcion
         /// </summary>
         public short ClienteValido(string codcliente)
         {
-            DataTable dt = new DataTable();
-            cnn = new SqlConnection();
             // The connection comes from the shared ser object and is closed once the value is read.
             cnn = ser.Abrir();
-            sql = "";
             sql = "SELECT CASE WHEN JURIDICA IS NULL THEN 0 WHEN CODTIPOOPERACIONDE IS NULL THEN 0 WHEN CODCIUDADDE IS NULL THEN 0 ELSE 1 END FROM CLIENTES WHERE CODCLIENTE = @codcliente";
             cmd = new SqlCommand(sql, cnn);
             cmd.Parameters.AddWithValue("@codcliente", (object)codcliente ?? DBNull.Value);
             try
             {
-                short cantidad_dr = Conversions.ToShort(cmd.ExecuteScalar());
-                return cantidad_dr;
+                return Conversions.ToShort(cmd.ExecuteScalar());
             }
             finally
             {
@@ -208,8 +204,6 @@ namespace Funcion
         /// </summary>
         public object executeScalar(string _sql)
         {
-            DataTable dt = new DataTable();
-            cnn = new SqlConnection();
             cnn = ser.Abrir();
             sql = _sql;
             cmd = new SqlCommand(sql, cnn);
@@ -231,14 +225,11 @@ namespace Funcion
         {
             DataTable dt = default;
             DataTable dtDocElectronico = new DataTable("DE");
-            // The table is freshly created, so clearing its rows has no effect.
-            dtDocElectronico.Rows.Clear();
             ser = new BD.ABD();
             cnn = ser.Abrir();
             try
             {
-                sql = "";
-                sql = @" SELECT C.CODCONFIGURACIONDE AS CODCONFIGURACIONDE, 
+                    sql = @" SELECT C.CODCONFIGURACIONDE AS CODCONFIGURACIONDE, 
  ISNULL(CANTIDADPETICIONES,0) AS CANTIDADPETICIONES,
  ISNULL(CANTIDADREINTENTOS,0) AS CANTIDADREINTENTOS,
  ISNULL(ASINCPETICIONVENTA,'') AS ASINCPETICIONVENTA,
@@ -292,12 +283,11 @@ namespace Funcion
         public void guardarDatosFacElectronica(long codigo, string cdc, long id_operacion, string deGenerado, string estado, string estadoIngenia, string kuDE, DatosTabla datosTabla)
         {
             // estado must not be null, because Trim is called on it.
-            if (Operators.CompareString(estado.Trim(), "", false) == 0)
+            if (estado.Trim() == "")
                 estado = null;
 
             ser = new BD.ABD();
             SqlConnection cnn2 = ser.Abrir();
-            sql = "";
             sql = "UPDATE " + datosTabla.nombreTabla + " SET CDC = @cdc, " + "\r\n" + "ID_OPERACION = " + Conversions.ToString(id_operacion) + ", XML_FIRMADO = @deGenerado, " + "\r\n" + "ESTADOSET = @estado , KUDE = @kuDE " + "\r\n" + "WHERE " + datosTabla.campoCodigo + " =" + Conversions.ToString(codigo);
             try
             {
@@ -330,12 +320,11 @@ namespace Funcion
         /// </summary>
         public void ActualizaEstadoSet(string codigo, string Mensaje, DatosTabla datosTabla)
         {
-            if (Operators.CompareString(Mensaje.Trim(), "", false) == 0)
+            if (Mensaje.Trim() == "")
                 Mensaje = null;
 
             ser = new BD.ABD();
             SqlConnection cnn2 = ser.Abrir();
-            sql = "";
             sql = "UPDATE " + datosTabla.nombreTabla + " SET ESTADOSET = @mensaje " + "\r\n" + "WHERE " + datosTabla.campoCodigo + "  = @codigo";
             try
             {
@@ -364,7 +353,6 @@ namespace Funcion
         {
             ser = new BD.ABD();
             SqlConnection cnn2 = ser.Abrir();
-            sql = "";
             sql = "UPDATE " + datosTabla.nombreTabla + " SET CDC = @cdc, " + "\r\n" + "ID_OPERACION = " + Conversions.ToString(id_operacion) + ", XML_FIRMADO = @deGenerado, " + "\r\n" + "NUMEROLOTE = @numeroLote, KUDE = @kuDE " + "\r\n" + "WHERE CAST(SUBSTRING(" + datosTabla.campoNumero + ",1,3) AS Integer)/*SUCURSAL*/ = '" + Conversions.ToString(nroEstablecimiento) + "' AND  " + "\r\n" + "CAST(SUBSTRING(" + datosTabla.campoNumero + ",4,3) AS Integer)/*PTOEXPEDICION*/ = '" + Conversions.ToString(ptoExpedicion) + "' AND " + "\r\n" + "CAST(SUBSTRING(" + datosTabla.campoNumero + ",7,7) AS Integer)/*ULTIMOS 7 DIGITOS*/ = '" + Conversions.ToString(nroDoc) + "'  " + "\r\n" + "AND CODCOMPROBANTE = " + Conversions.ToString(codcomprobante);
             try
             {
@@ -392,7 +380,7 @@ namespace Funcion
         /// </summary>
         public void guardaEstadoSetPorCDC(string cdc, string estadoSet, string MensajeSet, DatosTabla datosTabla)
         {
-            if (Operators.CompareString(MensajeSet.Trim(), "", false) == 0)
+            if (MensajeSet.Trim() == "")
                 MensajeSet = null;
             else
             {
@@ -403,7 +391,6 @@ namespace Funcion
 
             ser = new BD.ABD();
             SqlConnection cnn2 = ser.Abrir();
-            sql = "";
             // Every row with this CDC is updated. A null cdc matches rows whose CDC is an empty
             // string.
             sql = "UPDATE " + datosTabla.nombreTabla + " SET MENSAJESET = @mensajeSet,  estadoSet = @estadoSet/*, KUDE =   & kuDE & */ " + "\r\n" + "WHERE cdc = @cdc";
@@ -439,13 +426,12 @@ namespace Funcion
             var smtp = new SmtpClient();
             var mensaje = new MailMessage();
             DataTable dtConfiguracionMail = ObtenerConfigMail(EmpCodigo);
-            var clienteSmtp = smtp;
-            clienteSmtp.Port = Conversions.ToInteger(dtConfiguracionMail.Rows[0]["PUERTO"]);
-            clienteSmtp.Host = Conversions.ToString(dtConfiguracionMail.Rows[0]["HOST"]);
-            clienteSmtp.Credentials = new System.Net.NetworkCredential(Conversions.ToString(dtConfiguracionMail.Rows[0]["CREDENCIALMAIL"]), Conversions.ToString(dtConfiguracionMail.Rows[0]["CREDENCIALPASSW"]));
-            clienteSmtp.EnableSsl = true;
+            smtp.Port = Conversions.ToInteger(dtConfiguracionMail.Rows[0]["PUERTO"]);
+            smtp.Host = Conversions.ToString(dtConfiguracionMail.Rows[0]["HOST"]);
+            smtp.Credentials = new System.Net.NetworkCredential(Conversions.ToString(dtConfiguracionMail.Rows[0]["CREDENCIALMAIL"]), Conversions.ToString(dtConfiguracionMail.Rows[0]["CREDENCIALPASSW"]));
+            smtp.EnableSsl = true;
             // Timeout is in milliseconds, so 300000 is 5 minutes.
-            clienteSmtp.Timeout = 300000;
+            smtp.Timeout = 300000;
 
             // Each path is opened as a file attachment, so a missing file throws before anything
             // is sent.
@@ -457,13 +443,12 @@ namespace Funcion
 
             foreach (string _destinatario in Destinatarios)
                 mensaje.To.Add(_destinatario);
-            var correo = mensaje;
-            correo.From = new MailAddress("administracion@correo-emisor.example", "Emisor de Facturas");
-            correo.Subject = Asunto;
-            correo.CC.Add("administracion@correo-emisor.example");
-            correo.AlternateViews.Add(alternateView);
-            correo.IsBodyHtml = true;
-            correo.Priority = MailPriority.Normal;
+            mensaje.From = new MailAddress("administracion@correo-emisor.example", "Emisor de Facturas");
+            mensaje.Subject = Asunto;
+            mensaje.CC.Add("administracion@correo-emisor.example");
+            mensaje.AlternateViews.Add(alternateView);
+            mensaje.IsBodyHtml = true;
+            mensaje.Priority = MailPriority.Normal;
             // The message (with its attachments and views) and the client are disposed whether or
             // not Send throws.
             try
@@ -486,9 +471,7 @@ namespace Funcion
         public DataTable ObtenerConfigMail(long codempresa)
         {
             DataTable dtint = new DataTable();
-            SqlConnection ocnn;
-            ocnn = ser.Abrir();
-            sql = "";
+            SqlConnection ocnn = ser.Abrir();
             sql = @"SELECT ISNULL(PUERTO,'')PUERTO ,ISNULL(	HOST,'') HOST,ISNULL(	CREDENCIALMAIL,'') CREDENCIALMAIL,ISNULL(	CREDENCIALPASSW,'')CREDENCIALPASSW 
  FROM CONFIGURACIONDE CDE 
  WHERE  CDE.CODEMPRESA = " + Conversions.ToString(codempresa);
@@ -516,9 +499,8 @@ namespace Funcion
 
         public bool IsValidEmail(string email)
         {
-            // A null email does not equal the empty string here. It reaches Match, which throws on
-            // null.
-            if (Operators.CompareString(email, string.Empty, false) == 0)
+            // A null email counts as empty, so it is not valid.
+            if (string.IsNullOrEmpty(email))
                 return false;
             else // Return true if email is in valid email format.
             {
@@ -536,13 +518,10 @@ namespace Funcion
         /// </summary>
         public string CrearCondicionIn(DataTable dt)
         {
-            string condicion = "";
-            StringBuilder strb = new StringBuilder("");
-
-            int End = checked(dt.Rows.Count - 1);
-            for (int i = 0; i <= End; i++)
+            StringBuilder strb = new StringBuilder();
+            for (int i = 0; i < dt.Rows.Count; i++)
                 strb.Append(dt.Rows[i][0]).Append(",").Append("\r\n");
-            condicion = strb.ToString();
+            string condicion = strb.ToString();
             return condicion.Substring(0, condicion.LastIndexOf(","));
         }
 
@@ -552,13 +531,10 @@ namespace Funcion
         /// </summary>
         public string CrearCondicionIn(string[] dt)
         {
-            string condicion = "";
-            StringBuilder strb = new StringBuilder("");
-
-            int End = checked(dt.Length - 1);
-            for (int i = 0; i <= End; i++)
+            StringBuilder strb = new StringBuilder();
+            for (int i = 0; i < dt.Length; i++)
                 strb.Append(dt[i]).Append(",").Append("\r\n");
-            condicion = strb.ToString();
+            string condicion = strb.ToString();
             return condicion.Substring(0, condicion.LastIndexOf(","));
         }
 

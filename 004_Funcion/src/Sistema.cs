@@ -18,8 +18,7 @@ namespace Funcion
         /// </summary>
         public string AppPath(bool backSlash = false)
         {
-            string ret;
-            ret = Path.GetDirectoryName(Assembly.GetCallingAssembly().Location);
+            string ret = Path.GetDirectoryName(Assembly.GetCallingAssembly().Location);
             if (backSlash)
                 ret += "\\";
             return ret;
@@ -30,8 +29,7 @@ namespace Funcion
         /// </summary>
         public string AppExeName(bool fullPath = false)
         {
-            string ret;
-            ret = Assembly.GetCallingAssembly().Location;
+            string ret = Assembly.GetCallingAssembly().Location;
             FileInfo fi = new FileInfo(ret);
             if (fullPath)
                 ret = fi.FullName;
@@ -48,8 +46,7 @@ namespace Funcion
         /// </summary>
         public string DLLPath(bool backSlash = false)
         {
-            string ret;
-            ret = Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location);
+            string ret = Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location);
             if (backSlash)
                 ret += "\\";
             return ret;
@@ -60,8 +57,7 @@ namespace Funcion
         /// </summary>
         public string DLLName(bool fullPath = false)
         {
-            string ret;
-            ret =Assembly.GetExecutingAssembly().Location;
+            string ret = Assembly.GetExecutingAssembly().Location;
             FileInfo fi = new FileInfo(ret);
             if (fullPath)
                 ret = fi.FullName;
