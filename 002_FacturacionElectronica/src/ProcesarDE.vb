@@ -35,14 +35,14 @@ Public Class ProcesarDE
         codigoApiNominacion = ""
     End Sub
     Sub GuardarDatosLote(ByRef rsConsultaLote As EsquemasFacturacionElectronica.ConsultaDocumentoElectronico.OK201, datosTabla As DatosTabla)
-        Dim comproba As Integer
+        Dim tieneKude As Integer
         For Each item In rsConsultaLote.respuestaProcesamiento
             Dim mensaje As String = ""
             For Each itemre In item.resultados
                 mensaje &= itemre.mensajeSet & vbNewLine
             Next
             ' Gives 1 when the row already holds a stored KUDE, otherwise 0.
-            comproba = objFuncion.Descripcion_Tabla("CASE WHEN KUDE IS NULL THEN 0 ELSE 1 END", datosTabla.nombreTabla, "CDC", item.cdc, EmpCodigo)
+            tieneKude = objFuncion.Descripcion_Tabla("CASE WHEN KUDE IS NULL THEN 0 ELSE 1 END", datosTabla.nombreTabla, "CDC", item.cdc, EmpCodigo)
             ' The state and the joined messages are saved for every document, approved or not,
             ' before the user is told.
             objFuncion.guardaEstadoSetPorCDC(item.cdc, item.estadoSet, mensaje, datosTabla)
@@ -55,7 +55,7 @@ Public Class ProcesarDE
                     Try
                         Dim correo As String = objFuncion.Descripcion_Tabla("EMAIL", "CLIENTES", "CODCLIENTE", objFuncion.Descripcion_Tabla("CODCLIENTE", datosTabla.nombreTabla, "CDC", item.cdc, EmpCodigo), EmpCodigo)
                         Dim adjuntos As New List(Of String)
-                        If comproba = 1 Then
+                        If tieneKude = 1 Then
                             adjuntos.Add(Path.Combine(Path.GetTempPath, "KUDE_" & item.cdc & ".pdf"))
                             File.WriteAllBytes(adjuntos(0), Convert.FromBase64String(objFuncion.Descripcion_Tabla("KUDE", datosTabla.nombreTabla, "CDC", item.cdc, EmpCodigo)))
                         End If
@@ -104,7 +104,7 @@ Public Class ProcesarDE
             ' Time parts are not zero-padded, so 9:05:07 becomes "957".
             Dim dirArchivo As String = direccion & "\Temp_" & Now.ToShortDateString.Replace("/", "") & "_" & Now.Hour & Now.Minute & Now.Second & ".pdf"
             ' Write the decoded data to a file
-            File.WriteAllBytes(dirArchivo, Convert.FromBase64String(base64Data))
+            File.WriteAllBytes(dirArchivo, binaryData)
             printPDF(dirArchivo, Impresora)
         Catch ex As Exception
             MsgBox("Atencion(imprimirKude):" & vbNewLine & ex.Message, MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Facturacion Electronica")
@@ -174,8 +174,8 @@ Public Class ProcesarDE
                     End If
 
                 ElseIf response.StatusCode.GetHashCode = 400 Then
-                    Dim rsFE14 As EsquemasFacturacionElectronica.BadRequest400 = JsonConvert.DeserializeObject(Of EsquemasFacturacionElectronica.BadRequest400)(response.Content)
-                    MsgBox("Atención API:" & vbNewLine & rsFE14.message, MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Facturacion Electronica")
+                    Dim rsError As EsquemasFacturacionElectronica.BadRequest400 = JsonConvert.DeserializeObject(Of EsquemasFacturacionElectronica.BadRequest400)(response.Content)
+                    MsgBox("Atención API:" & vbNewLine & rsError.message, MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Facturacion Electronica")
                 Else
                     MsgBox("Atencion API:" & vbNewLine & response.ErrorMessage, MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Facturacion Electronica")
                 End If
@@ -192,7 +192,7 @@ Public Class ProcesarDE
     ''' </summary>
     Private Async Sub AguardarRespuestaLote(resultados As EsquemasFacturacionElectronica.DocmentoElectronicoAsincronoResponse.OK201, datosTabla As DatosTabla, codComprobante As Integer, dtComprobantes As DataTable)
         Dim nroProtocol As String = ""
-        Dim BxN = True
+        Dim omitirConsulta = True
         Try
             ' A GUARDADO batch is not polled. Every row in dtComprobantes is marked GUARDADO so
             ' the stored state matches what the user was told.
@@ -202,12 +202,12 @@ Public Class ProcesarDE
                 For Each row As DataRow In dtComprobantes.Rows
                     objFuncion.ActualizaEstadoSet(row(datosTabla.campoCodigo), "GUARDADO", datosTabla)
                 Next
-                BxN = True
+                omitirConsulta = True
             Else
                 If resultados.datosProcesamientoLote.numeroProtocoloAutorizacion Is Nothing Then
-                    BxN = True
+                    omitirConsulta = True
                 Else
-                    BxN = False
+                    omitirConsulta = False
                 End If
                 ' A state other than OK is only shown to the user. Polling still goes ahead if a
                 ' protocol number was returned.
@@ -222,7 +222,7 @@ Public Class ProcesarDE
         End Try
         ' Polling happens only when the batch reply carried a protocol number. A GUARDADO state or
         ' a missing number ends here.
-        If BxN Then
+        If omitirConsulta Then
             Exit Sub 'Si ocurrio un error para el proceso de lote, salimos del sub
         End If
 

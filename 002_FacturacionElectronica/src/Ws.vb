@@ -94,9 +94,7 @@ Public Class Ws
             Return Nothing
         End If
 
-        Dim apiUrl As String = urlBase + url
-
-        apiUrl = urlBase & url
+        Dim apiUrl As String = urlBase & url
         Dim cliente As New RestClient(apiUrl)
 
         Dim peticion As New RestRequest
