@@ -8,10 +8,10 @@ Public Class ConfiguracionVersionXml
     Const FilePath As String = "configuracionversion.xml"
 
     ''' <summary>
-    ''' The integer -1 becomes the string "-1", which is returned when a node is missing.
+    ''' "-1" is returned when a node is missing.
     ''' </summary>
-    Public proveedorxml As String = -1
-    Public versionxml As String = -1
+    Public proveedorxml As String = "-1"
+    Public versionxml As String = "-1"
 
     Public Sub New()
 
@@ -30,12 +30,12 @@ Public Class ConfiguracionVersionXml
             If proveedorNode IsNot Nothing Then
                 ' The value stays on the instance, so a later read that lacks this node returns
                 ' the earlier value.
-                proveedorxml = proveedorNode.InnerText.ToString().Trim()
+                proveedorxml = proveedorNode.InnerText.Trim()
 
             End If
 
             If versionNode IsNot Nothing Then
-                versionxml = versionNode.InnerText.ToString().Trim()
+                versionxml = versionNode.InnerText.Trim()
             End If
 
             Return {proveedorxml, versionxml}

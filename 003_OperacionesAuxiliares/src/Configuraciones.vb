@@ -11,16 +11,16 @@ Public Class Configuraciones
     Private Sub cmbApife_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbApife.SelectedIndexChanged
         Dim desval As String = ""
         Dim codval As Integer = 0
-        Dim provedoor As New Proveedores
+        Dim proveedores As New Proveedores
 
         desval = cmbApife.Text.Trim
         ' Text matching none of the three providers leaves Tag at 0.
-        If UCase(desval) = UCase(provedoor.Ingenia.desproveedor) Then
-            codval = provedoor.Ingenia.codproveedor
-        ElseIf UCase(desval) = UCase(provedoor.GarlaRel.desproveedor) Then
-            codval = provedoor.GarlaRel.codproveedor
-        ElseIf UCase(desval) = UCase(provedoor.Kiga.desproveedor) Then
-            codval = provedoor.Kiga.codproveedor
+        If UCase(desval) = UCase(proveedores.Ingenia.desproveedor) Then
+            codval = proveedores.Ingenia.codproveedor
+        ElseIf UCase(desval) = UCase(proveedores.GarlaRel.desproveedor) Then
+            codval = proveedores.GarlaRel.codproveedor
+        ElseIf UCase(desval) = UCase(proveedores.Kiga.desproveedor) Then
+            codval = proveedores.Kiga.codproveedor
         End If
 
         cmbApife.Text = desval
@@ -30,16 +30,16 @@ Public Class Configuraciones
 
     Public Sub confiiniciales()
         Dim codval As Integer = Principal.codproveedorxml
-        Dim provedoor As New Proveedores
+        Dim proveedores As New Proveedores
         Dim desval As String = ""
 
         ' A stored code matching no provider leaves the text empty but keeps that code in Tag.
-        If codval = provedoor.Ingenia.codproveedor Then
-            desval = provedoor.Ingenia.desproveedor
-        ElseIf codval = provedoor.GarlaRel.codproveedor Then
-            desval = provedoor.GarlaRel.desproveedor
-        ElseIf codval = provedoor.Kiga.codproveedor Then
-            desval = provedoor.Kiga.desproveedor
+        If codval = proveedores.Ingenia.codproveedor Then
+            desval = proveedores.Ingenia.desproveedor
+        ElseIf codval = proveedores.GarlaRel.codproveedor Then
+            desval = proveedores.GarlaRel.desproveedor
+        ElseIf codval = proveedores.Kiga.codproveedor Then
+            desval = proveedores.Kiga.desproveedor
         End If
 
         cmbApife.Text = desval

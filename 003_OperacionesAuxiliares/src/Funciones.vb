@@ -160,11 +160,7 @@ Module Principal
 
     Public Sub ConfiguracionFactura()
 
-        Dim assembly As [System].Reflection.Assembly = [System].Reflection.Assembly.GetExecutingAssembly()
-        Dim path As [String] = assembly.Location
-
-        Dim dir As [String] = path
-        dir = System.IO.Path.GetDirectoryName(path)
+        Dim dir As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location)
         ' The file is looked up next to the running assembly, not in the working directory.
         Dim info As New System.IO.FileInfo(dir & "\ElriVo.xml")
         Dim xDoc As New System.Xml.XmlDocument()
